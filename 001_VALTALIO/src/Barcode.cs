@@ -722,7 +722,7 @@ namespace VALTALIO
 					case "1101011011": 		lChr = ':'; 		break;
 					case "1101101011": 		lChr = '/'; 		break;
 					case "1101101101": 		lChr = '.'; 		break;
-					case "101100110011": 	lChr = '+'; 		break;
+					case "1011011011": 		lChr = '+'; 		break;
 					case "1011001001": 		lChr = 'A'; lCharType = (int) CharacterTypes.StartCharacter ; break;
 					case "1001001011": 		lChr = 'B'; lCharType = (int) CharacterTypes.StartCharacter ; break;
 					case "1010010011": 		lChr = 'C'; lCharType = (int) CharacterTypes.StartCharacter ; break;
@@ -1440,7 +1440,7 @@ namespace VALTALIO
 			// as a checksum mismatch.
 			int lSystemDigit = GetSystemDigit_EAN13(lRS) ;
 			// This runs whether or not mCheckSum is set; the EAN path always verifies.
-			int lCalc = 10 - ((lSum_Odd + lSum_Even + lSystemDigit) % 10) ;
+			int lCalc = (10 - ((lSum_Odd + lSum_Even + lSystemDigit) % 10)) % 10 ;
 			if(lRS.CheckSum != lCalc)
 			{
 				lRS.StatusCode = (int) StatusCodes.Invalid_CheckSum_Value ;
@@ -2298,9 +2298,9 @@ namespace VALTALIO
 			bool lDeleted = true ;
 			while(lDeleted == true)
 			{
+				lDeleted = false ;
 				for(int h = 0 ; h < SG.BarList.Count ; h++)
 				{
-					lDeleted = false ;
 					if(h < SG.BarList.Count)
 					{
 						lRS1 = (RowStatisticBar) SG.BarList[h] ;
@@ -3235,8 +3235,8 @@ namespace VALTALIO
 
 		/// <summary>
 		/// Builds BarcodeValue from translated data characters, using the A, B or C column of the
-		/// table according to the character's set. Set C values are written as their number.
-		/// Example: value 42 is appended as "42".
+		/// table according to the character's set. Set C values are written as their two-digit
+		/// number. Example: value 5 is appended as "05".
 		/// </summary>
 		private int GetBarcodeValue_Code128(RowStatisticBar pRS)
 		{
@@ -3295,7 +3295,7 @@ namespace VALTALIO
 							// decide between numeric and character output.
 							if(lCH.CharacterSet == START_C)
 							{
-								lRS.BarcodeValue = lRS.BarcodeValue + ((byte) lCH.CharacterUnit).ToString();
+								lRS.BarcodeValue = lRS.BarcodeValue + ((byte) lCH.CharacterUnit).ToString("00");
 							}
 							else
 							{
@@ -3517,7 +3517,7 @@ mCode128.Add (new Code128(5,"10001001100",'%','%',5));
 mCode128.Add (new Code128(6,"10011001000",'&','&',6));
 
 //7		
-mCode128.Add (new Code128(7,"10011000100",'`','`',7));
+mCode128.Add (new Code128(7,"10011000100",'\'','\'',7));
 
 //8		
 mCode128.Add (new Code128(8,"10001100100",'(','(',8));
@@ -3541,7 +3541,7 @@ mCode128.Add (new Code128(13,"10011011100",'-','-',13));
 mCode128.Add (new Code128(14,"10011001110",'.','.',14));
 
 //15		
-mCode128.Add (new Code128(15,"10111001100",'\\','\\',15));
+mCode128.Add (new Code128(15,"10111001100",'/','/',15));
 
 //16		
 mCode128.Add (new Code128(16,"10011101100",'0','0',16));
@@ -3592,7 +3592,7 @@ mCode128.Add (new Code128(30,"11011011000",'>','>',30));
 mCode128.Add (new Code128(31,"11011000110",'?','?',31));
 
 //32	11000110110
-mCode128.Add (new Code128(32,"11000110110",'&','&',32));
+mCode128.Add (new Code128(32,"11000110110",'@','@',32));
 
 //33		
 mCode128.Add (new Code128(33,"10100011000",'A','A',33));
@@ -3676,7 +3676,7 @@ mCode128.Add (new Code128(58,"11101100010",'Z','Z',58));
 mCode128.Add (new Code128(59,"11100011010",'[','[',59));
 
 //60		
-mCode128.Add (new Code128(60,"11101111010",'/','/',60));
+mCode128.Add (new Code128(60,"11101111010",'\\','\\',60));
 
 //61		
 mCode128.Add (new Code128(61,"11001000010",']',']',61));
@@ -3688,7 +3688,7 @@ mCode128.Add (new Code128(62,"11110001010",'^','^',62));
 mCode128.Add (new Code128(63,"10100110000",'_','_',63));
 
 //64		
-mCode128.Add (new Code128(64,"10100001100",(char) 0,'\'',64));
+mCode128.Add (new Code128(64,"10100001100",(char) 0,'`',64));
 
 //65		
 mCode128.Add (new Code128(65,"10010110000",(char) 1,'a',65));
@@ -3781,7 +3781,7 @@ mCode128.Add (new Code128(93,"10100011110",(char) 29,'}',93));
 mCode128.Add (new Code128(94,"10001011110",(char) 30,'~',94));
 
 //95		
-mCode128.Add (new Code128(95,"10111101000",(char) 0,(char) 127,95));
+mCode128.Add (new Code128(95,"10111101000",(char) 31,(char) 127,95));
 
 //96		
 mCode128.Add (new Code128(96,"10111100010",(char) 0,(char) 0,96));
@@ -4826,12 +4826,15 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		}
 
 		/// <summary>
-		/// Yes is 0, and Process_Code39 tests for 0 directly.
+		/// Yes is 0, and Process_Code39 tests for 0 directly. WithCheckSum and NoCheckSum name the
+		/// same values.
 		/// </summary>
 		public enum CheckSums
 		{
 			Yes					= (int) 0,
-			No					= (int) 1
+			No					= (int) 1,
+			WithCheckSum		= Yes,
+			NoCheckSum			= No
 		}
 
 		public enum StatusCodes

@@ -4679,7 +4679,8 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 					lGraph.Dispose();
 					lBitmap.Dispose();
 
-					lBitmap = new Bitmap(lWidth,lHeight,PixelFormat.Format24bppRgb);
+					// 32 bits a pixel: Mono does not draw a 24-bit bitmap in a PictureBox.
+					lBitmap = new Bitmap(lWidth,lHeight,PixelFormat.Format32bppRgb);
 					lGraph = Graphics.FromImage(lBitmap);
 					// Draw the image
 					lGraph.FillRectangle(new SolidBrush(Color.White), new Rectangle(0, 0, lWidth, lHeight));

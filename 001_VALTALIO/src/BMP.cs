@@ -24,10 +24,20 @@ namespace BITMAP
 		}
 
 		/// <summary>
-		/// Loads a tif, bmp, jpg or gif file into a 32-bit bitmap, closes the file and hands the
-		/// bitmap on as SetBitmap does.
+		/// Loads a tif, bmp, jpg or gif file as LoadBitmapFile does and hands the bitmap on as
+		/// SetBitmap does.
 		/// </summary>
 		public Bitmap SetBitmapFile(string pFileName)
+		{
+			Bitmap lBitmap = LoadBitmapFile(pFileName) ;
+			SetBitmap(lBitmap) ;
+			return lBitmap ;
+		}
+
+		/// <summary>
+		/// Loads an image file into a 32-bit bitmap that can be drawn on, and closes the file.
+		/// </summary>
+		public static Bitmap LoadBitmapFile(string pFileName)
 		{
 			try
 			{
@@ -38,7 +48,6 @@ namespace BITMAP
 				}
 				// Mono leaves the copy without a resolution, which SetRegion passes on.
 				lBitmap.SetResolution(96,96) ;
-				SetBitmap(lBitmap) ;
 				return lBitmap ;
 			}
 			catch(Exception e)

@@ -1,7 +1,6 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using Errors ;
 
 namespace FIPIC
 {
@@ -26,17 +25,7 @@ namespace FIPIC
 
 		public void LoadPictureBox(string pFileName)
 		{
-			try
-			{
-				using(Image lImage = Image.FromFile(pFileName))
-				{
-					LoadPictureBox(new Bitmap(lImage)) ;
-				}
-			}
-			catch(Exception e)
-			{
-				throw new FI_LoadException("Unable to load " + pFileName + ". " + e.Message) ;
-			}
+			LoadPictureBox(BITMAP.BMP.LoadBitmapFile(pFileName)) ;
 		}
 	}
 }

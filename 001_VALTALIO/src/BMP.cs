@@ -20,6 +20,11 @@ namespace BITMAP
 
 		public void SetBitmap(Bitmap pBitmap)
 		{
+			// Mono makes bitmaps without a resolution, which SetRegion passes on.
+			if(pBitmap.HorizontalResolution <= 0 || pBitmap.VerticalResolution <= 0)
+			{
+				pBitmap.SetResolution(96,96) ;
+			}
 			mSegment.SegmentBitmap = pBitmap ;
 		}
 

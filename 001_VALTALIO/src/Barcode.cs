@@ -1444,7 +1444,7 @@ namespace VALTALIO
 			if(lRS.CheckSum != lCalc)
 			{
 				lRS.StatusCode = (int) StatusCodes.Invalid_CheckSum_Value ;
-				lRS.StatusMessage = "Invalid Checksum value " + lCalc.ToString() + ". Expected " + lRS.CheckSum.ToString() ;
+				lRS.StatusMessage = "Invalid Checksum value " + lRS.CheckSum.ToString() + ". Expected " + lCalc.ToString() ;
 			}
 			return lRS.StatusCode ;
 		}

@@ -111,22 +111,27 @@ namespace VALTALIO.Tests
 			yield return new object[] { Barcode.BarcodeTypes.Code93, Star93 + "110101000" + "110100100" + "101101100" + "100101110" + Star93 + "1", "AB", false };
 			// Codabar A12B.
 			yield return new object[] { Barcode.BarcodeTypes.Codabar, string.Join("0", "1011001001", "101011001", "101001011", "1001001011"), "A12B", true };
-			// EAN-13 4006381333931 reads without its check digit; then with check digit 2.
+			// EAN-13 4006381333931 reads without its check digit; then with check digit 2, which the
+			// status names before the expected 1.
 			yield return new object[] { Barcode.BarcodeTypes.EAN_13, Ean4006381333931, "400638133393", true };
-			yield return new object[] { Barcode.BarcodeTypes.EAN_13, "10100011010100111010111101111010001001011001101010100001010000101000010111010010000101101100101", "400638133393", false };
+			yield return new object[] { Barcode.BarcodeTypes.EAN_13, "10100011010100111010111101111010001001011001101010100001010000101000010111010010000101101100101", "400638133393", false, "Invalid Checksum value 2. Expected 1" };
 			// UPC-A 036000291452 reads without its system and check digits.
 			yield return new object[] { Barcode.BarcodeTypes.UPC_A, "10100011010111101010111100011010001101000110101010110110011101001100110101110010011101101100101", "03600029145", true };
 		}
 
 		[Theory]
 		[MemberData(nameof(Symbols))]
-		public void EachTypeDecodesItsSymbolAndChecksIt(Barcode.BarcodeTypes pType, string pModules, string pValue, bool pGoodCheck)
+		public void EachTypeDecodesItsSymbolAndChecksIt(Barcode.BarcodeTypes pType, string pModules, string pValue, bool pGoodCheck, string pStatus = null)
 		{
 			ListView lList = Read(Draw(pModules), pType);
 
 			Assert.Equal(1, lList.Items.Count);
 			Assert.Equal(pValue, Value(lList));
 			Assert.Equal(pGoodCheck, Status(lList) == "");
+			if (pStatus != null)
+			{
+				Assert.Equal(pStatus, Status(lList));
+			}
 		}
 
 		public static IEnumerable<object[]> SymbolsOfTheMendedSlips()
@@ -164,6 +169,13 @@ namespace VALTALIO.Tests
 			Assert.Equal(2, lList.Items.Count);
 			Assert.Equal("AB", Value(lList, 1));
 
+			lBarcode.SetRegion(0, 0, 200, 60);
+			lList = Read(lBarcode);
+			Assert.Equal(1, lList.Items.Count);
+			Assert.Equal("AB", Value(lList));
+
+			// An image drawn in memory has no resolution of its own under Mono.
+			lBarcode = new Barcode { BitmapImage = Draw(Code39AB, Code39AB) };
 			lBarcode.SetRegion(0, 0, 200, 60);
 			lList = Read(lBarcode);
 			Assert.Equal(1, lList.Items.Count);

@@ -51,8 +51,6 @@ namespace BITMAP
 				{
 					lBitmap = new Bitmap(lImage) ;
 				}
-				// Mono leaves the copy without a resolution, which SetRegion passes on.
-				lBitmap.SetResolution(96,96) ;
 				return lBitmap ;
 			}
 			catch(Exception e)

@@ -826,10 +826,7 @@ namespace VALTALIO
 					// Start/stop marking must come before the checksum, which locates C and K by
 					// counting back from the end.
 					lCode = CheckStartStop_Code93(lRS) ;
-					if(mCheckSum == Barcode.CheckSums.Yes)
-					{
-						lCode = CalculateCheckSum_Code93(lRS) ;
-					}
+					lCode = CalculateCheckSum_Code93(lRS) ;
 					lCode = GetBarcodeValue_Code93(lRS) ;
 					// The raw text goes through the Code 39 extended table, so the shift
 					// characters ($ % / +) are combined with the next character.
@@ -869,6 +866,10 @@ namespace VALTALIO
 			lCH2 = (RowStatisticBar.Character) lRS.Characters[lRS.Characters.Count - 2] ;
 			lCH1.CharacterType = (int) CharacterTypes.CheckSumCharacter ;
 			lCH2.CharacterType = (int) CharacterTypes.CheckSumCharacter ;
+			if(mCheckSum == Barcode.CheckSums.No)
+			{
+				return (int) Barcode.StatusCodes.No_Error ;
+			}
 			// The start character is included in the loop, but its CheckSum is 0, so it adds
 			// nothing.
 			for(int i = lChecksum_Count - 4 ; i >= 0 ; i--)
@@ -2919,7 +2920,7 @@ namespace VALTALIO
 			RowStatisticBar lRS = pRS ;
 			try
 			{
-				RowStatisticBar.Character lCH = (RowStatisticBar.Character) lRS.Characters[0] ;
+				RowStatisticBar.Character lCH = (RowStatisticBar.Character) lRS.Characters[lRS.Characters.Count - 1] ;
 				if(lCH.CharacterItems.Count != 3 )
 				{
 					lRS.StatusCode = (int) StatusCodes.Invalid_Start_Character ;
@@ -3254,7 +3255,7 @@ namespace VALTALIO
 			{
 				lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 				lCD = (Code128) mCode128[lCH.CodeIndex] ;
-				if(lCH.CharacterType == (int) CharacterTypes.DataCharacter)
+				if(lCH.CharacterType == (int) CharacterTypes.DataCharacter || lCH.CharacterType == (int) CharacterTypes.FunctionCharacter)
 				{
 					if(lCH.StatusCode == (int) StatusCodes.Unable_To_Translate)
 					{
@@ -3302,7 +3303,7 @@ namespace VALTALIO
 								lRS.BarcodeValue = lRS.BarcodeValue + lCH.CharacterUnit.ToString() ;
 							}
 						}
-						else if(lCH.ActionValue == 3)	// FNC3
+						else if(lCH.ActionType == (int) ActionTypes.Shift)
 						{
 							lShift	   = true ;
 							lShiftSet = lCH.CharacterSet2 ;
@@ -3365,10 +3366,6 @@ namespace VALTALIO
 			Code128 lCD = new Code128(0,"",' ',' ',0) ;
 			int lSum = 0 ;
 			int lCount = lRS.Characters.Count ;
-			if(mCheckSum == Barcode.CheckSums.No)
-			{
-				return ;
-			}
 			// The checksum symbol is taken as the one just before stop when the last character is
 			// stop, and otherwise as the last character.
 			lChk = (RowStatisticBar.Character) pRS.Characters[lCount - 1] ;
@@ -3379,6 +3376,10 @@ namespace VALTALIO
 			// Its weighted value is zeroed so that it does not count toward its own check.
 			lChk.CheckSum    = 0 ;
 			lChk.CharacterType = (int) CharacterTypes.CheckSumCharacter ;
+			if(mCheckSum == Barcode.CheckSums.No)
+			{
+				return ;
+			}
 			int lCounter = 1 ;
 			for (int i = 0 ; i < lCount ; i ++)
 			{

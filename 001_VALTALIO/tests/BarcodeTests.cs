@@ -60,19 +60,19 @@ namespace VALTALIO.Tests
 		/// <summary>
 		/// Processes the image as a caller does and returns the rows the demo shows.
 		/// </summary>
-		static ListView Read(Barcode pBarcode, Barcode.BarcodeTypes pType = Barcode.BarcodeTypes.Code39)
+		static ListView Read(Barcode pBarcode, Barcode.BarcodeTypes pType = Barcode.BarcodeTypes.Code39, Barcode.CheckSums pCheckSum = Barcode.CheckSums.Yes)
 		{
 			pBarcode.BarcodeType = pType;
-			pBarcode.CheckSum = Barcode.CheckSums.Yes;
+			pBarcode.CheckSum = pCheckSum;
 			pBarcode.Process();
 			ListView lList = new ListView();
 			pBarcode.SetListView(lList);
 			return lList;
 		}
 
-		static ListView Read(Bitmap pImage, Barcode.BarcodeTypes pType = Barcode.BarcodeTypes.Code39)
+		static ListView Read(Bitmap pImage, Barcode.BarcodeTypes pType = Barcode.BarcodeTypes.Code39, Barcode.CheckSums pCheckSum = Barcode.CheckSums.Yes)
 		{
-			return Read(new Barcode { BitmapImage = pImage }, pType);
+			return Read(new Barcode { BitmapImage = pImage }, pType, pCheckSum);
 		}
 
 		static string Value(ListView pList, int pRow = 0)
@@ -147,13 +147,16 @@ namespace VALTALIO.Tests
 			// EAN-13 4006381333900 and UPC-A 036000291490: check digit 0.
 			yield return new object[] { Barcode.BarcodeTypes.EAN_13, "10100011010100111010111101111010001001011001101010100001010000101000010111010011100101110010101", "400638133390" };
 			yield return new object[] { Barcode.BarcodeTypes.UPC_A, "10100011010111101010111100011010001101000110101010110110011101001100110101110011101001110010101", "03600029149" };
+			// Unchecked, the check symbols of Code 128 (63) and Code 93 (C and K) stay out of the value.
+			yield return new object[] { Barcode.BarcodeTypes.Code128B, StartB + "10100011000" + "10010000110" + "10100110000" + Stop128, "Ab", Barcode.CheckSums.No };
+			yield return new object[] { Barcode.BarcodeTypes.Code93, Star93 + "110101000" + "110100100" + "110011010" + "100101110" + Star93 + "1", "AB", Barcode.CheckSums.No };
 		}
 
 		[Theory]
 		[MemberData(nameof(SymbolsOfTheMendedSlips))]
-		public void TablesAndChecksReadGoodSymbolsRight(Barcode.BarcodeTypes pType, string pModules, string pValue)
+		public void TablesAndChecksReadGoodSymbolsRight(Barcode.BarcodeTypes pType, string pModules, string pValue, Barcode.CheckSums pCheckSum = Barcode.CheckSums.Yes)
 		{
-			ListView lList = Read(Draw(pModules), pType);
+			ListView lList = Read(Draw(pModules), pType, pCheckSum);
 
 			Assert.Equal(pValue, Value(lList));
 			Assert.Equal("", Status(lList));

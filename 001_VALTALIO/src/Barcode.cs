@@ -263,7 +263,6 @@ namespace VALTALIO
 		/// </summary>
 		public void ProcessGeneric()
 		{
-			int	lReturnCode ;
 			try
 			{
 				SG.Abort = false ;
@@ -278,14 +277,14 @@ namespace VALTALIO
 						
 					case Barcode.BarcodeTypes.Code39:
 					case Barcode.BarcodeTypes.Code39Extended:
-						lReturnCode = Process_Code39() ;
+						Process_Code39() ;
 						SetText() ;
 						break ;
 					case Barcode.BarcodeTypes.Code128:
 					case Barcode.BarcodeTypes.Code128A:
 					case Barcode.BarcodeTypes.Code128B:
 					case Barcode.BarcodeTypes.Code128C:
-						lReturnCode = Process_Code128() ;
+						Process_Code128() ;
 						SetText() ;
 						break ;
 					case Barcode.BarcodeTypes.Standard2of5:
@@ -297,7 +296,7 @@ namespace VALTALIO
 						SetText() ;
 						break;
 					case Barcode.BarcodeTypes.Code93:
-						lReturnCode = Process_Code93() ;
+						Process_Code93() ;
 						SetText() ;
 						break ;
 					case Barcode.BarcodeTypes.Codabar:
@@ -306,7 +305,7 @@ namespace VALTALIO
 						break ;
 					case Barcode.BarcodeTypes.EAN_13:
 					case Barcode.BarcodeTypes.UPC_A:
-						lReturnCode = Process_EAN13() ;
+						Process_EAN13() ;
 						SetText() ;
 						break ;
 					default:
@@ -398,7 +397,6 @@ namespace VALTALIO
 		{
 			try
 			{
-				System.Drawing.Bitmap lB ;
 				System.Drawing.Rectangle lR ;
 
 				if(mBitmap == null)
@@ -418,7 +416,6 @@ namespace VALTALIO
 				{
 					throw new Errors.FI_LoadException("Invalid Region parameters. ") ;
 				}
-				lB = mBitmap ;
 				lR = new Rectangle(pX,pY,pWidth,pHeight);
 				System.Drawing.Bitmap bmOut = new Bitmap(lR.Width,lR.Height);
 				bmOut.SetResolution(mBitmap.HorizontalResolution,mBitmap.VerticalResolution);
@@ -427,7 +424,7 @@ namespace VALTALIO
 
 				// Draw portion of image to new graphics object. Dimensions help determine
 				// portion of image to grab.
-				g.DrawImage(lB, 0, 0, lR, GraphicsUnit.Pixel);
+				g.DrawImage(mBitmap, 0, 0, lR, GraphicsUnit.Pixel);
 				g.Dispose();
 
 				// Update picturebox with newly drawn image.
@@ -450,9 +447,7 @@ namespace VALTALIO
                     return new Bitmap(1, 1);
                 }
 
-                BitmapVector BV = BM.OriginalSample(i);
-                Bitmap mL = BV.GetBitmap();
-                return mL;
+                return BM.OriginalSample(i).GetBitmap();
             }
             catch (Exception e)
             {
@@ -469,9 +464,7 @@ namespace VALTALIO
                     return "Not available with Demo version";
                 }
 
-                BitmapVector BV = BM.OriginalSample(i);
-                string lReturn = BV.PrintRTF();
-                return lReturn;
+                return BM.OriginalSample(i).PrintRTF();
             }
             catch (Exception e)
             {
@@ -504,10 +497,8 @@ namespace VALTALIO
 				}
 				DB.InitializeListView(pList);
 				DB.SetListViewHeaders1(pList);
-				DataView dataview = SG.SegementDataView1 ;
-				DB.LoadBarListView(pList,dataview);
-				dataview = SG.SegementDataView2 ;
-				DB.LoadBarListView(pList,dataview);
+				DB.LoadBarListView(pList,SG.SegementDataView1);
+				DB.LoadBarListView(pList,SG.SegementDataView2);
 			}
 			catch(Exception e)
 			{
@@ -784,7 +775,6 @@ namespace VALTALIO
 					lNarrowWidth = -1 ;
 					for(int i = 0 ; i < lRS.Items.Count ; i ++)
 					{
-						lITM = (RowStatisticBar.Item) lRS.Items[i];
 						// Every 6 items start a new character. A leftover item at the end becomes
 						// a character of its own.
 						if(i % 6 == 0)
@@ -840,7 +830,6 @@ namespace VALTALIO
 			}
 			catch(Exception e)
 			{
-				string lMsg = e.Message ;
 				throw new Errors.FI_Exception(e.Message) ;
 			}
 			return lCode ;
@@ -971,9 +960,8 @@ namespace VALTALIO
 				return false ;
 			}
 				
-			catch(Exception e)
+			catch(Exception)
 			{
-				string lMsg = e.Message ;
 				return false ;
 			}
 		}
@@ -1335,7 +1323,6 @@ namespace VALTALIO
 			}
 			catch(Exception e)
 			{
-				string lMsg = e.Message ;
 				throw new Errors.FI_Exception(e.Message) ;
 			}
 			return lCode ;
@@ -1574,7 +1561,6 @@ namespace VALTALIO
 
 			for(int i = pFrom ; i <= pUntil ; i ++)
 			{
-				lITM = (RowStatisticBar.Item) lRS.Items[i];
 				if(lCount % pModulo == 0)
 				{
 					lCount = 0 ;
@@ -2059,7 +2045,6 @@ namespace VALTALIO
 			}
 			catch(Exception e)
 			{
-				string lMsg = e.Message ;
 				throw new Errors.FI_Exception(e.Message) ;
 			}
 			return lReturn ;
@@ -2986,8 +2971,6 @@ namespace VALTALIO
 			int lCount = 0 ;
 			string lBinary = "" ;
 
-			Code128 lCodeTemp = new Code128(0,"",' ',' ',0) ;
-
 			Initialize_Code128() ;
 			try
 			{
@@ -3016,7 +2999,6 @@ namespace VALTALIO
 					lNarrow = -1 ;
 					for(int i = 0 ; i < lRS.Items.Count ; i ++)
 					{
-						lITM = (RowStatisticBar.Item) lRS.Items[i];
 						if(i % 6 == 0)
 						{
 							lCH = new RowStatisticBar.Character() ;
@@ -3074,7 +3056,6 @@ namespace VALTALIO
 			}
 			catch(Exception e)
 			{
-				string lMsg = e.Message ;
 				throw new Errors.FI_Exception(e.Message) ;
 			}
 			return lReturnCode ;
@@ -3363,7 +3344,7 @@ namespace VALTALIO
 			RowStatisticBar lRS = pRS ;
 			RowStatisticBar.Character lCH ;
 			RowStatisticBar.Character lChk ;
-			Code128 lCD = new Code128(0,"",' ',' ',0) ;
+			Code128 lCD ;
 			int lSum = 0 ;
 			int lCount = lRS.Characters.Count ;
 			// The checksum symbol is taken as the one just before stop when the last character is
@@ -4010,7 +3991,6 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 					for(int j = 0 ; j < SG.BarList.Count ; j ++)
 					{
 						RowStatisticBar lRS = (RowStatisticBar) SG.BarList[j] ;
-						lCharacterCount = lRS.Characters.Count ;
 						lRS.BarcodeValue = "" ;
 						if(lRS.BarcodeRawValue.Trim().Length > 0)
 						{
@@ -4435,8 +4415,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		/// </summary>
 		private int GetCheckSum_Code39(int pTotal)
 		{
-			int lMod = pTotal % 43 ;
-			return lMod;
+			return pTotal % 43 ;
 		}
 
 		/// <summary>
@@ -4449,7 +4428,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		/// </summary>
 		private string GetBinary(int pNarrowWidth,bool pBlack,int pWidth)
 		{
-			int lModulo = (int) pWidth / (int) pNarrowWidth ;
+			int lModulo = pWidth / pNarrowWidth ;
 			int lRemainder = pWidth % pNarrowWidth ;
 			string lChar = "0" ;
 			string lReturn = "" ;
@@ -4528,9 +4507,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		{
 			get
 			{
-				Assembly assem = Assembly.GetExecutingAssembly();
-				string lCopy = "Copyright © 2007 Example Works, LLC. All rights reserved.";
-				return lCopy ;
+				return "Copyright © 2007 Example Works, LLC. All rights reserved.";
 			}
 		}
 
@@ -4592,8 +4569,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 			{
 				// mResults is null until SetText or Results has filled it, so this needs a prior
 				// run.
-				int lCount = mResults.Length ;
-				return lCount ;
+				return mResults.Length ;
 			}
 		}
 		[Browsable(false)]

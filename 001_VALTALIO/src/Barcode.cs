@@ -376,11 +376,11 @@ namespace VALTALIO
 			PictureBox.LoadPictureBox(pFileName);
 			BitmapImage  = PictureBox.ImageOriginal ;
 		}
-		public System.Drawing.Bitmap ScaleImage(System.Drawing.Bitmap pBitmap,int lWidth,int lHeight)
+		public System.Drawing.Bitmap ScaleImage(System.Drawing.Bitmap pBitmap,int pWidth,int pHeight)
 		{
 			try
 			{
-				return BM.ScaleImage(pBitmap,lWidth,lHeight) ;
+				return BM.ScaleImage(pBitmap,pWidth,pHeight) ;
 
 			}
 			catch(Exception e)
@@ -497,8 +497,8 @@ namespace VALTALIO
 				}
 				DB.InitializeListView(pList);
 				DB.SetListViewHeaders1(pList);
-				DB.LoadBarListView(pList,SG.SegementDataView1);
-				DB.LoadBarListView(pList,SG.SegementDataView2);
+				DB.LoadBarListView(pList,SG.SegmentDataView1);
+				DB.LoadBarListView(pList,SG.SegmentDataView2);
 			}
 			catch(Exception e)
 			{
@@ -624,8 +624,8 @@ namespace VALTALIO
 					{
 						lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 						lCH.BinaryValues = "" ;
-						int lChactItemCount = lCH.CharacterItems.Count;
-						for(int j = 0 ; j < lChactItemCount; j++)
+						int lCharacterItemCount = lCH.CharacterItems.Count;
+						for(int j = 0 ; j < lCharacterItemCount; j++)
 						{
 							lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 							lCharacter = "0" ; // White
@@ -804,8 +804,8 @@ namespace VALTALIO
 					{
 						lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 						lCH.BinaryValues = "" ;
-						int lChactItemCount = lCH.CharacterItems.Count;
-						for(int j = 0 ; j < lChactItemCount; j++)
+						int lCharacterItemCount = lCH.CharacterItems.Count;
+						for(int j = 0 ; j < lCharacterItemCount; j++)
 						{
 							lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 							lBinary = GetBinary(lNarrowWidth,lCI.Black,lCI.Width) ;
@@ -1237,9 +1237,9 @@ namespace VALTALIO
 			string lBinary = "" ;
 			int lCode = 0 ;
 			int lCount = 0 ;
-			int lParityCharacter = 3 ;
-			int lPartyCharacters_0 = 5 ;
-			int lHalfDataCharacters = 4 ;
+			int lGuardItems = 3 ;
+			int lCenterGuardItems = 5 ;
+			int lDigitItems = 4 ;
 			int lPosFrom = 0 ;
 			int lPosTo = 0 ;
 
@@ -1270,26 +1270,26 @@ namespace VALTALIO
 
 					// Start guard: items 0..2 become one 3-item character.
 					lPosFrom = 0 ;
-					lPosTo = lParityCharacter - 1 ;	//Must have a 3 character start code
-					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,3); 
+					lPosTo = lGuardItems - 1 ;	//Must have a 3 character start code
+					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,lGuardItems); 
 
 					// Left half: items 3..26, grouped by 4 (two bars, two spaces per digit),
 					// giving six characters.
 					lPosFrom = lPosTo +1 ;
-					lPosTo = lPosFrom +(6*lHalfDataCharacters) - 1;;	//Half of data count
-					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,4); 
+					lPosTo = lPosFrom +(6*lDigitItems) - 1 ;	//Half of data count
+					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,lDigitItems); 
 
 					// Centre guard: items 27..31 become one 5-item character.
 					lPosFrom = lPosTo + 1 ;
-					lPosTo = lPosFrom + lPartyCharacters_0 - 1;;	//Center guard
-					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,5); 
+					lPosTo = lPosFrom + lCenterGuardItems - 1 ;	//Center guard
+					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,lCenterGuardItems); 
 
 					// Right half plus stop guard: items 32..58, grouped by 4. This gives six digit
 					// characters and then the 3-item stop guard as the seventh, so the row ends
 					// with 15 characters in all.
 					lPosFrom = lPosTo + 1 ;
-					lPosTo = lPosFrom + (6*lHalfDataCharacters) +(lParityCharacter) - 1 ;	//Half of data count and stop code
-					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,4); 
+					lPosTo = lPosFrom + (6*lDigitItems) +(lGuardItems) - 1 ;	//Half of data count and stop code
+					lCode = Parse_EAN13(lRS,lPosFrom,lPosTo,lDigitItems); 
 
 					//ReadBinaryValues
 					lBinary = "" ;
@@ -1298,8 +1298,8 @@ namespace VALTALIO
 					{
 						lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 						lCH.BinaryValues = "" ;
-						int lChactItemCount = lCH.CharacterItems.Count;
-						for(int j = 0 ; j < lChactItemCount; j++)
+						int lCharacterItemCount = lCH.CharacterItems.Count;
+						for(int j = 0 ; j < lCharacterItemCount; j++)
 						{
 							lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 							// Uses the row-wide minimum width collected by Parse_EAN13, so a
@@ -2416,22 +2416,22 @@ namespace VALTALIO
 				int lCount = 0 ;
 
 				lCount = lRS.Characters.Count ;
-				int lNarrowCount = 0;
+				int lWideCount = 0;
 				for(int i = 0 ; i < lCount ; i ++)
 				{
 					lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 
 					// sort by width
 					lCH.CharacterItems.Sort(new FISEG.CharacterItemSort(1));
-					lNarrowCount = 0 ;
+					lWideCount = 0 ;
 					for(int j = 0 ; j < lCH.CharacterItems.Count ; j ++)
 					{
 						lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 
-						if(lCI.Black == lBlack && lNarrowCount < 2)
+						if(lCI.Black == lBlack && lWideCount < 2)
 						{
 							lCI.Wide  = true ;
-							lNarrowCount ++ ;
+							lWideCount ++ ;
 						}
 					}
 					// sort back by sequence
@@ -2466,9 +2466,9 @@ namespace VALTALIO
 					lAssignedItems = false ;
 					lCH = (RowStatisticBar.Character) lRS.Characters[i] ;
 					lCH.BinaryValues = "" ;
-					int lChactItemCount = lCH.CharacterItems.Count;
+					int lCharacterItemCount = lCH.CharacterItems.Count;
 					lCharacter = "" ;
-					for(int j = 0 ; j < lChactItemCount; j++)
+					for(int j = 0 ; j < lCharacterItemCount; j++)
 					{
 						lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 						if(lCI.Black == lBlack)
@@ -2491,14 +2491,14 @@ namespace VALTALIO
 						// the start and stop set by Process_2of5Int keep their type.
 						if(this.BarcodeType != BarcodeTypes.Interleaved2of5 || lCH.CharacterType == (int) CharacterTypes.DataCharacter)
 						{
-							string  lRVal1 = "" ;
-							int     lRVal2 = 0 ;
-							string  lRVal3 = "" ;
-							int lReturnCode = GetCharacter_2of5(lCH.BinaryValues,ref lRVal1,ref lRVal2,ref lRVal3) ;
-							lCH.CharacterValue = lRVal1 ;
-							lCH.CharacterType = lRVal2 ;
+							string  lCharacterValue = "" ;
+							int     lCharacterType = 0 ;
+							string  lStatusMessage = "" ;
+							int lReturnCode = GetCharacter_2of5(lCH.BinaryValues,ref lCharacterValue,ref lCharacterType,ref lStatusMessage) ;
+							lCH.CharacterValue = lCharacterValue ;
+							lCH.CharacterType = lCharacterType ;
 							lCH.StatusCode = lReturnCode ;
-							lCH.StatusMessage = lRVal3 ;
+							lCH.StatusMessage = lStatusMessage ;
 						}
 					}
 				}
@@ -2542,7 +2542,7 @@ namespace VALTALIO
 		{
 			char lChr = mErrorCharacter ;
 			pCharacterType = (int) CharacterTypes.DataCharacter ;
-			int lChr2 = (int) StatusCodes.No_Error ;
+			int lReturnCode = (int) StatusCodes.No_Error ;
 			try
 			{
 				switch(pBits)
@@ -2586,12 +2586,12 @@ namespace VALTALIO
 						lChr = '9' ;
 						break;
 					default :
-						lChr2 = (int) StatusCodes.Unable_To_Translate ;
+						lReturnCode = (int) StatusCodes.Unable_To_Translate ;
 						pReturnMessage = "Invalid character string: " + pBits ;
 						break;
 				}
 				pCharacter = lChr.ToString()  ;
-				return lChr2 ;
+				return lReturnCode ;
 			}
 			catch(Exception e)
 			{
@@ -2635,7 +2635,7 @@ namespace VALTALIO
 			RowStatisticBar.Character lCH ;
 			RowStatisticBar.Character lChk ;
 			int lCheckSum = 0 ;
-			bool lValue = true ;
+			bool lWeightThree = true ;
 			int lCheckSum_Offset = 2 ;	//Uses to adjust for start character and stop character
 			try
 			{
@@ -2657,15 +2657,15 @@ namespace VALTALIO
 						{
 							return ;
 						}
-						if(lValue)
+						if(lWeightThree)
 						{
 							lCH.CheckSum = (int.Parse(lCH.CharacterValue) * 3) ;
-							lValue = false ;
+							lWeightThree = false ;
 						}
 						else
 						{
 							lCH.CheckSum = int.Parse(lCH.CharacterValue) ;
-							lValue = true ;
+							lWeightThree = true ;
 						}
 					}
 				}
@@ -2716,8 +2716,8 @@ namespace VALTALIO
 			int lSequence = 0 ;
 			int lSequenceCharacterItem = 0 ;
 			int lSequenceCharacterItem2 = 0 ;
-			bool lBarcode = false ;
-			int lBarCount = 0 ;
+			bool lDataPair = false ;
+			int lItemCount = 0 ;
 			try
 			{
 				RowStatisticBar.CharacterItem lCI ;
@@ -2743,34 +2743,34 @@ namespace VALTALIO
 					{
 						lRS.Items.RemoveAt(0) ;
 					}
-					lBarCount = lRS.Items.Count ;
-					for(int j = 0 ; j < lBarCount ; j ++)
+					lItemCount = lRS.Items.Count ;
+					for(int j = 0 ; j < lItemCount ; j ++)
 					{
 						// Cuts at item 0 (start), at item 3 before the end (stop), and at items 4,
 						// 14, 24 and so on (data pairs). Example: 17 items give start 0..3, one
 						// pair 4..13, and stop 14..16.
 						if( j == 0                    ||
-							j == lBarCount - 3        ||
-							((j-4) % 10 == 0 && j > 3 && j < lBarCount -3)
+							j == lItemCount - 3        ||
+							((j-4) % 10 == 0 && j > 3 && j < lItemCount -3)
 						 ) 
 						{
 							if( j == 0                    ||
-							j == lBarCount - 3        
+							j == lItemCount - 3        
 								)
-							{lBarcode = false;}
+							{lDataPair = false;}
 							else
-							{lBarcode = true ;}
+							{lDataPair = true ;}
 
 							lCH = new RowStatisticBar.Character() ;
 							lCH.Sequence = lSequence++ ;
 							lCH.CharacterType = (int) CharacterTypes.DataCharacter ;
 							// Assign Start & Stop Characters
-							if(lBarcode == false && j == 0) lCH.CharacterType = (int) CharacterTypes.StartCharacter ;
-							if(lBarcode == false && j == lBarCount -3) lCH.CharacterType = (int) CharacterTypes.StopCharacter;
+							if(lDataPair == false && j == 0) lCH.CharacterType = (int) CharacterTypes.StartCharacter ;
+							if(lDataPair == false && j == lItemCount -3) lCH.CharacterType = (int) CharacterTypes.StopCharacter;
 
 							lSequenceCharacterItem = 0 ;
 							lRS.Characters.Add(lCH) ;
-							if(lBarcode)
+							if(lDataPair)
 							{
 								lCH2 = new RowStatisticBar.Character() ;
 								lCH2.Sequence = lSequence++ ;
@@ -2783,7 +2783,7 @@ namespace VALTALIO
 
 						// Start and stop characters keep both bars and spaces in order, which the
 						// start/stop validators read.
-						if(lBarcode == false)
+						if(lDataPair == false)
 						{
 							lCI = new RowStatisticBar.CharacterItem();
 							lCI.Sequence  = lSequenceCharacterItem++;
@@ -2794,7 +2794,7 @@ namespace VALTALIO
 
 						// Inside a data block, bars go to the first digit and spaces to the
 						// second.
-						if(lBarcode)
+						if(lDataPair)
 						{
 							if(lITM.Black)
 							{
@@ -3029,8 +3029,8 @@ namespace VALTALIO
 						lCH.CharacterSet =  lDefaultCharacterSet;
 						lCH.CharacterSet2 =  lDefaultCharacterSet;
 						lCH.BinaryValues = "" ;
-						int lChactItemCount = lCH.CharacterItems.Count;
-						for(int j = 0 ; j < lChactItemCount; j++)
+						int lCharacterItemCount = lCH.CharacterItems.Count;
+						for(int j = 0 ; j < lCharacterItemCount; j++)
 						{
 							lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[j] ;
 							lBinary = GetBinary(lNarrow,lCI.Black,lCI.Width) ;
@@ -3071,9 +3071,9 @@ namespace VALTALIO
 			RowStatisticBar.Character lCH = pCH ;
 			string lBits = lCH.BinaryValues.Trim() ;
 			int lMax = mCode128.Count;
-			int lStartFuncCharA = 0;
-			int lStartFuncCharC = 96;
-			int lEndFuncCharA = 95;
+			int lFirstDataValue = 0;
+			int lFirstFunctionValue = 96;
+			int lLastDataValue = 95;
 			Code128 lC128 = new Code128(-1,"",' ',' ',32);
 			for(int i = 0 ; i < lMax ; i ++)
 			{
@@ -3094,12 +3094,12 @@ namespace VALTALIO
 				return lCH.StatusCode ;
 			}
 			lCH.CodeIndex = lC128.CodeValue ;
-			if(lC128.CodeValue >= lStartFuncCharA && lC128.CodeValue <= lEndFuncCharA)
+			if(lC128.CodeValue >= lFirstDataValue && lC128.CodeValue <= lLastDataValue)
 			{
 				lCH.CharacterType = (int) CharacterTypes.DataCharacter ;
 				return (int) StatusCodes.No_Error ;
 			}else
-			if(lC128.CodeValue >= lStartFuncCharC)
+			if(lC128.CodeValue >= lFirstFunctionValue)
 			{
 				// In set C, values 96, 97 and 99 are still data, because set C encodes digit pairs
 				// up to 99.
@@ -3891,8 +3891,8 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 					{
 						lCH = (RowStatisticBar.Character) lRS.Characters[j] ;
 						lCH.BinaryValues = "" ;
-						int lChactItemCount = lCH.CharacterItems.Count;
-						for(int k = 0 ; k < lChactItemCount ; k ++)
+						int lCharacterItemCount = lCH.CharacterItems.Count;
+						for(int k = 0 ; k < lCharacterItemCount ; k ++)
 						{
 							lCI = (RowStatisticBar.CharacterItem) lCH.CharacterItems[k] ;
 							if(lCI.Black == true)
@@ -4078,8 +4078,8 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		{
 			RowStatisticBar.Character lCH ;
 			int lCount = 0  ;
-			int lCount2 = 0 ;
-			int lWrong = 0 ;
+			int lActualCount = 0 ;
+			int lDataCount = 0 ;
 
 			try
 			{
@@ -4089,13 +4089,13 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 					lCH = (RowStatisticBar.Character) pRS.Characters[i] ;
 					if(lCH.CharacterType == (int) CharacterTypes.DataCharacter)
 					{
-						lWrong ++ ;
+						lDataCount ++ ;
 					}
-					lCount2 ++ ;
+					lActualCount ++ ;
 				}
-				if(pType == "DATA") { return lWrong ;}
-				if(pType == "ACTUAL") { return lCount2; }
-				return lCount2 ;
+				if(pType == "DATA") { return lDataCount ;}
+				if(pType == "ACTUAL") { return lActualCount; }
+				return lActualCount ;
 			}
 			catch(Exception e)
 			{
@@ -4125,15 +4125,15 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 				mResults      = new string[SG.BarList.Count];
 				for(int i = 0 ; i < SG.BarList.Count ; i++)
 				{
-					RowStatisticBar Orx = (RowStatisticBar) SG.BarList[i] ;
-					lStr = Orx.BarcodeValue;
+					RowStatisticBar lRS = (RowStatisticBar) SG.BarList[i] ;
+					lStr = lRS.BarcodeValue;
 					mText = mText + lStr ;
 					// Example: values "123", "" and " X" give "123\r\n X".
 					if(lStr.Length > 0 && lStr[0] != ' ')
 					{
 						mText = mText + "\r\n";
 					}
-					mResults[i] = Orx.BarcodeValue;
+					mResults[i] = lRS.BarcodeValue;
 				}
 
 			}
@@ -4428,7 +4428,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		/// </summary>
 		private string GetBinary(int pNarrowWidth,bool pBlack,int pWidth)
 		{
-			int lModulo = pWidth / pNarrowWidth ;
+			int lModules = pWidth / pNarrowWidth ;
 			int lRemainder = pWidth % pNarrowWidth ;
 			string lChar = "0" ;
 			string lReturn = "" ;
@@ -4441,12 +4441,12 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 			// thin bars this rounding never applies.
 			if(lRemainder > 5)
 			{
-				lModulo++ ;
+				lModules++ ;
 			}
 			// No symbology decoded here uses an element wider than 4 modules, so wider runs are
 			// clipped rather than producing a pattern no table can match.
-			if(lModulo > 4) { lModulo = 4 ; }
-			for(int i = 0 ; i < lModulo ; i ++)
+			if(lModules > 4) { lModules = 4 ; }
+			for(int i = 0 ; i < lModules ; i ++)
 			{
 				lReturn = lReturn + lChar ;
 			}

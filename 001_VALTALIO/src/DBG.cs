@@ -28,11 +28,11 @@ namespace DEBUG
 		}
 
 		/// <summary>
-		/// The columns of the component table behind SegementDataView1 and SegementDataView2.
+		/// The columns of the component table behind SegmentDataView1 and SegmentDataView2.
 		/// </summary>
 		public void SetListViewHeaders1(ListView pList)
 		{
-			foreach(DataColumn lColumn in mSegment.SegementDataView1.Table.Columns)
+			foreach(DataColumn lColumn in mSegment.SegmentDataView1.Table.Columns)
 			{
 				pList.Columns.Add(lColumn.ColumnName,60,HorizontalAlignment.Left) ;
 			}

@@ -37,8 +37,8 @@ namespace FISEG
 		/// <summary>
 		/// The components of the last scan: view 1 the bars, view 2 the rest.
 		/// </summary>
-		public DataView  SegementDataView1 ;
-		public DataView  SegementDataView2 ;
+		public DataView  SegmentDataView1 ;
+		public DataView  SegmentDataView2 ;
 		/// <summary>
 		/// The image of the next scan, handed over by BMP.
 		/// </summary>
@@ -59,8 +59,8 @@ namespace FISEG
 			mComponents.Columns.Add("Width",typeof(int)) ;
 			mComponents.Columns.Add("Pixels",typeof(int)) ;
 			mComponents.Columns.Add("Bar",typeof(bool)) ;
-			SegementDataView1 = new DataView(mComponents,"Bar = true","Sequence",DataViewRowState.CurrentRows) ;
-			SegementDataView2 = new DataView(mComponents,"Bar = false","Sequence",DataViewRowState.CurrentRows) ;
+			SegmentDataView1 = new DataView(mComponents,"Bar = true","Sequence",DataViewRowState.CurrentRows) ;
+			SegmentDataView2 = new DataView(mComponents,"Bar = false","Sequence",DataViewRowState.CurrentRows) ;
 		}
 
 		public void LoadSegmentMatrix()

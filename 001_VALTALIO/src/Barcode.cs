@@ -1593,9 +1593,9 @@ namespace VALTALIO
 		private int GetCharacter_EAN13(RowStatisticBar.Character pCH)
 		{
 			RowStatisticBar.Character lCH = pCH ;
-			int lOdd = 0 ;
-			int lEven = 1 ;
-			int lAll = 2 ;
+			int lOdd = (int) EncodingType_EAN13.OddParity ;
+			int lEven = (int) EncodingType_EAN13.EvenParity ;
+			int lAll = (int) EncodingType_EAN13.AllCharacters ;
 
 			lCH.CharacterType        = (int) CharacterTypes.DataCharacter ;
 
@@ -3948,7 +3948,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 
 					// Three characters means start, at least one data character and stop; the
 					// status text counts data characters only.
-					if(lCharacterCount < 3 && lRS.StatusCode == 0)
+					if(lCharacterCount < 3 && lRS.StatusCode == (int) StatusCodes.No_Error)
 					{
 						lRS.StatusCode = (int) StatusCodes.Results_Less_Than_Three_Characters ;
 						lRS.StatusMessage = "Invalid length on results, must be at least 1 character";
@@ -3956,9 +3956,8 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 					//Astericks are required on the start and stop
 					CheckStartStop_Code39(lRS);
 
-					// CheckSums.Yes is 0, so this is the checksum-enabled path. It is skipped once
-					// any earlier status is set.
-					if(mCheckSum == 0 && lRS.StatusCode == 0)
+					// The check is skipped once any earlier status is set.
+					if(mCheckSum == Barcode.CheckSums.Yes && lRS.StatusCode == (int) StatusCodes.No_Error)
 					{
 						lCH = (RowStatisticBar.Character) lRS.Characters[lRS.Characters.Count - 2] ;
 						lCH.CharacterType = (int) CharacterTypes.CheckSumCharacter ;

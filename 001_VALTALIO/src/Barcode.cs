@@ -3397,7 +3397,6 @@ namespace VALTALIO
 		{
 			try
 			{
-				RowStatisticBar.Character lCH = new RowStatisticBar.Character() ;
 				RowStatisticBar lRS ;
 
 				for(int i = 0 ; i < SG.BarList.Count ; i++)
@@ -3420,7 +3419,7 @@ namespace VALTALIO
 		private void PrintBarcodeCodeDetail()
 		{
 			RowStatisticBar.CharacterItem lCI ;
-			RowStatisticBar.Character lCH = new RowStatisticBar.Character() ;
+			RowStatisticBar.Character lCH ;
 			for(int i = 0 ; i < SG.BarList.Count ; i++)
 			{
 				RowStatisticBar lRS = (RowStatisticBar) SG.BarList[i] ;

@@ -4802,8 +4802,7 @@ mCode128.Add (new Code128(STOP_CHARACTER,"11000111010",(char) 0,(char) 0,STOP_CH
 		}
 
 		/// <summary>
-		/// Yes is 0, and Process_Code39 tests for 0 directly. WithCheckSum and NoCheckSum name the
-		/// same values.
+		/// WithCheckSum and NoCheckSum name the same values as Yes and No.
 		/// </summary>
 		public enum CheckSums
 		{
